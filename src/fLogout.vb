@@ -1,0 +1,32 @@
+Public Class fLogout
+
+    Private Sub fLogout_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        InitializeAsync()
+        WebView1.Source = New Uri("https://radiko.jp/member/logout/complete")
+    End Sub
+
+    Private Sub WebView1_SourceChanged(sender As Object, e As Microsoft.Web.WebView2.Core.CoreWebView2SourceChangedEventArgs) Handles WebView1.SourceChanged
+        ' Only an exact match on the home URL closes the window; any other path or a query string
+        ' keeps it open.
+        Select Case WebView1.Source.ToString
+            Case "https://radiko.jp/"
+                Close()
+                Return
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Uses CacheDir as the browser data folder, so the logout acts on the session the app stored
+    ''' there.
+    ''' </summary>
+    Private Async Sub InitializeAsync()
+
+        '環境設定
+        Dim envOption = Await Microsoft.Web.WebView2.Core.CoreWebView2Environment.CreateAsync(Nothing, CacheDir)
+
+
+        Await WebView1.EnsureCoreWebView2Async(envOption)
+
+
+    End Sub
+End Class
