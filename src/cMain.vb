@@ -96,6 +96,11 @@ Public Class cMain
         AutoStartDelay = GetIni("Settings", "AutoStartDelay", 0, IniFile)
         RegionId = GetIni("Settings", "RegionId", "", IniFile)
 
+        ' 放送局ボタンの画像
+        listennowoff = My.Resources.listennowoff
+        listennowon = My.Resources.listennowon
+        nowonair = My.Resources.nowonair
+
         ' フォーム表示
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)

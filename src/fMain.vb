@@ -397,6 +397,7 @@ Public Class fMain
         Me.Timer1.Start()
     End Sub
     Private Sub Timer5_Tick(sender As Object, e As EventArgs) Handles Timer5.Tick
+        Me.Timer5.Stop()
         Try
             If _Station.Length > 0 Then
                 ' The date in the schedule URL is taken five hours back, so from 00:00 to 04:59
