@@ -1,0 +1,141 @@
+' Stand-in for the Microsoft.Web.WebView2 package (WinForms WebView2 control), used only off Windows.
+' It shows a blank page, loads each address with WebRequest and runs no scripts.
+Imports System.Net
+Imports System.Threading
+Imports Microsoft.Web.WebView2.Core
+
+Namespace Microsoft.Web.WebView2.WinForms
+    Public Class CoreWebView2CreationProperties
+    End Class
+
+    Public Class WebView2
+        Inherits Control
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Event NavigationCompleted As EventHandler(Of CoreWebView2NavigationCompletedEventArgs)
+        Public Event SourceChanged As EventHandler(Of CoreWebView2SourceChangedEventArgs)
+        Public Property CreationProperties As CoreWebView2CreationProperties
+        Public Property ZoomFactor As Double = 1.0R
+        Private _Source As Uri
+        Private _Load As Integer    ' number of the latest load; older loads raise nothing
+        Private _Context As SynchronizationContext
+
+        Public Sub New()
+            Me.BackColor = Color.White
+        End Sub
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
+
+        Public Property Source As Uri
+            Get
+                Return _Source
+            End Get
+            Set(value As Uri)
+                ' Only the part after '#' changed: a same-document navigation, nothing is loaded.
+                Dim sameDoc As Boolean = _Source IsNot Nothing AndAlso value.Fragment <> "" AndAlso
+                    _Source.GetLeftPart(UriPartial.Query) = value.GetLeftPart(UriPartial.Query)
+                _Source = value
+                Me._Context = SynchronizationContext.Current
+                If sameDoc Then
+                    Me._Context.Post(Sub(s) RaiseEvent SourceChanged(Me, New CoreWebView2SourceChangedEventArgs), Nothing)
+                Else
+                    Navigate(True)
+                End If
+            End Set
+        End Property
+
+        Public Sub Reload()
+            Me._Context = SynchronizationContext.Current
+            Navigate(False)
+        End Sub
+
+        ' Loads Source off the UI thread, following redirects, and posts the events back.
+        Private Sub Navigate(raiseFirst As Boolean)
+            Me._Load += 1
+            Dim id As Integer = Me._Load
+            Dim address As Uri = _Source
+            If raiseFirst Then PostSourceChanged(id, address)
+            Task.Run(
+                Sub()
+                    Dim ok As Boolean = False
+                    Try
+                        Do
+                            Console.Error.WriteLine(address.ToString)
+                            Dim req As HttpWebRequest = WebRequest.Create(address.GetLeftPart(UriPartial.Query))
+                            req.Proxy = Nothing
+                            req.AllowAutoRedirect = False
+                            Dim res As HttpWebResponse
+                            Try
+                                res = req.GetResponse()
+                            Catch ex As WebException When ex.Response IsNot Nothing
+                                res = ex.Response
+                            End Try
+                            Dim code As Integer = res.StatusCode
+                            Dim location As String = res.Headers("Location")
+                            res.Close()
+                            If code < 300 OrElse code >= 400 OrElse location Is Nothing Then
+                                ok = code >= 200 AndAlso code < 300
+                                Exit Do
+                            End If
+                            address = New Uri(address, location)
+                            PostSourceChanged(id, address)
+                        Loop
+                    Catch ex As Exception
+                    End Try
+                    Me._Context.Post(Sub(s)
+                                         If id = Me._Load Then RaiseEvent NavigationCompleted(Me, New CoreWebView2NavigationCompletedEventArgs(ok))
+                                     End Sub, Nothing)
+                End Sub)
+        End Sub
+
+        Private Sub PostSourceChanged(id As Integer, address As Uri)
+            Me._Context.Post(Sub(s)
+                                 If id <> Me._Load Then Return
+                                 _Source = address
+                                 RaiseEvent SourceChanged(Me, New CoreWebView2SourceChangedEventArgs)
+                             End Sub, Nothing)
+        End Sub
+
+        Public Function ExecuteScriptAsync(script As String) As Task(Of String)
+            Console.Error.WriteLine(script)
+            Return Task.FromResult("null")
+        End Function
+
+        Public Function EnsureCoreWebView2Async(Optional environment As CoreWebView2Environment = Nothing) As Task
+            Return Task.CompletedTask
+        End Function
+    End Class
+End Namespace
+
+Namespace Microsoft.Web.WebView2.Core
+    Public Class CoreWebView2Environment
+        Public ReadOnly Property UserDataFolder As String
+
+        Private Sub New(userDataFolder As String)
+            Me.UserDataFolder = userDataFolder
+        End Sub
+
+        Public Shared Function CreateAsync(Optional browserExecutableFolder As String = Nothing, Optional userDataFolder As String = Nothing, Optional options As CoreWebView2EnvironmentOptions = Nothing) As Task(Of CoreWebView2Environment)
+            Return Task.FromResult(New CoreWebView2Environment(userDataFolder))
+        End Function
+    End Class
+
+    Public Class CoreWebView2EnvironmentOptions
+    End Class
+
+    Public Class CoreWebView2NavigationCompletedEventArgs
+        Inherits EventArgs
+        Public ReadOnly Property IsSuccess As Boolean
+
+        Public Sub New(isSuccess As Boolean)
+            Me.IsSuccess = isSuccess
+        End Sub
+    End Class
+
+    Public Class CoreWebView2SourceChangedEventArgs
+        Inherits EventArgs
+    End Class
+End Namespace
