@@ -4,8 +4,9 @@
 
 ''' <summary>
 ''' Starts the radiko.jp site stand-in once, with the program's requests redirected to it, and
-''' the program itself through cMain.Main on an STA thread of its own, as a user starts it. Test
-''' code reaches the window through Run, which runs on the program's UI thread.
+''' the program itself through cMain.Main, as a user starts it, on one STA thread for the whole
+''' run (Mono's WindowsFormsSynchronizationContext stays with the first UI thread). Test code
+''' reaches the window through Run, which runs on that thread.
 ''' </summary>
 Friend Class App
     Implements IDisposable
@@ -13,8 +14,9 @@ Friend Class App
     Public Shared ReadOnly Site As New RadikoSite.Site
     Public Shared ReadOnly Data As String = Path.Combine(Path.GetTempPath(), "RadikoPlayerTests")
     Public Shared ReadOnly IniPath As String = Path.Combine(Data, "RadikoPlayer", "RadikoPlayer.ini")
+    Private Shared ReadOnly Starts As New Concurrent.BlockingCollection(Of ManualResetEventSlim)
     Public Main As fMain
-    Private ReadOnly ui As Thread
+    Private ReadOnly ended As New ManualResetEventSlim
 
     Shared Sub New()
         ' The settings go to a folder of the tests' own, not to the user's.
@@ -22,6 +24,19 @@ Friend Class App
         Directory.CreateDirectory(Path.GetDirectoryName(IniPath))
         Site.Start()
         RadikoSite.Site.Redirect(Site.Port)
+        Dim ui As New Thread(Sub()
+                                 ' The program's command line is empty, as when a user starts it, not
+                                 ' the test host's. My.Application is one per thread.
+                                 Dim my = GetType(fMain).Assembly.GetType("RadikoPlayer.My.MyProject").GetProperty("Application", Any Or Reflection.BindingFlags.Static).GetValue(Nothing)
+                                 my.GetType().GetProperty("InternalCommandLine", Any).SetValue(my, New ObjectModel.ReadOnlyCollection(Of String)({}))
+                                 For Each done In Starts.GetConsumingEnumerable()
+                                     cMain.Main()
+                                     done.Set()
+                                 Next
+                             End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.IsBackground = True
+        ui.Start()
     End Sub
 
     ''' <summary>Starts the program with these lines in its settings file, or with the file as it is.</summary>
@@ -30,13 +45,11 @@ Friend Class App
         ' The last run's named mutex goes with its handle, else Main takes this for a second copy.
         GC.Collect()
         GC.WaitForPendingFinalizers()
-        ui = New Thread(AddressOf cMain.Main)
-        ui.SetApartmentState(ApartmentState.STA)
-        ui.IsBackground = True
-        ui.Start()
-        Assert.True(WaitFor(Function() Application.OpenForms.OfType(Of fMain).Any()), "the main window did not open")
-        Main = Application.OpenForms.OfType(Of fMain).First()
-        Assert.True(WaitFor(Function() Run(Function() Main.Visible)), "the main window was not shown")
+        Starts.Add(ended)
+        Assert.True(WaitFor(Function() Application.OpenForms.OfType(Of fMain).Any(Function(f) f.IsHandleCreated And Not f.IsDisposed)), "the main window did not open")
+        Main = Application.OpenForms.OfType(Of fMain).First(Function(f) f.IsHandleCreated And Not f.IsDisposed)
+        ' The clock is set by Timer1 once fMain_Load has run.
+        Assert.True(WaitFor(Function() Run(Function() Main.Label2.Text) <> "00月00日(日) 00:00"), "the main window was not loaded")
     End Sub
 
     Public Function Run(Of T)(f As Func(Of T)) As T
@@ -48,9 +61,14 @@ Friend Class App
     End Sub
 
     ''' <summary>Opens a form on the UI thread without waiting for it, as a modal dialog blocks.</summary>
-    Public Sub Later(a As Action)
-        Main.BeginInvoke(a)
-    End Sub
+    Public Function Later(a As Action) As Func(Of Boolean)
+        Dim done As Boolean
+        Main.BeginInvoke(Sub()
+                             a()
+                             done = True
+                         End Sub)
+        Return Function() done
+    End Function
 
     Public Function Find(Of T As Form)() As T
         Return Run(Function() Application.OpenForms.OfType(Of T).FirstOrDefault())
@@ -78,8 +96,21 @@ Friend Class App
         Return If(p IsNot Nothing, p.GetValue(target), target.GetType().GetField(name, Any).GetValue(target))
     End Function
 
+    ''' <summary>A click on the tray icon.</summary>
+    Public Sub Tray(button As MouseButtons)
+        Run(Sub() [Call](Main, "NotifyIcon1_MouseClick", Main.NotifyIcon1, New MouseEventArgs(button, 1, 0, 0, 0)))
+    End Sub
+
+    ''' <summary>The stations of the buttons in the main window.</summary>
+    Public Function Buttons() As String()
+        Return Run(Function() Main.FlowLayoutPanel1.Controls.OfType(Of ucMainStationButton)().Select(Function(b) b.Station).ToArray())
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' Under Mono, DoEvents takes the quit message of a window closed while Timer4 polls the
+        ' page, and the program would not end: the window is closed once Timer4 is done.
+        Assert.True(WaitFor(Function() Run(Function() Not Main.Timer4.Enabled And Not New StackTrace().ToString().Contains("Timer4_Tick"))))
         Later(Sub() Main.Close())
-        ui.Join(30000)
+        Assert.True(ended.Wait(10000), "the program did not end")
     End Sub
 End Class
