@@ -66,7 +66,7 @@ Public Class fNotify3
             ' 開く
             ii = New ucNotify3Item()
             ii.Name = "開く"
-            ii.Title = "Radik Player を開く"
+            ii.Title = "RadikoPlayer を開く"
             AddHandler ii.Click, AddressOf ucNotifyItem_Click
             .Add(ii)
 

@@ -110,7 +110,11 @@ Friend Class App
         ' Under Mono, DoEvents takes the quit message of a window closed while Timer4 polls the
         ' page, and the program would not end: the window is closed once Timer4 is done.
         Assert.True(WaitFor(Function() Run(Function() Not Main.Timer4.Enabled And Not New StackTrace().ToString().Contains("Timer4_Tick"))))
-        Later(Sub() Main.Close())
+        ' Mono leaves the pop-ups open when their owner closes, as Windows does not.
+        Later(Sub()
+                  Array.ForEach(Main.OwnedForms, Sub(f) f.Close())
+                  Main.Close()
+              End Sub)
         Assert.True(ended.Wait(10000), "the program did not end")
     End Sub
 End Class
