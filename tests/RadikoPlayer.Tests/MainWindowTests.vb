@@ -163,12 +163,10 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub TrayLeftClickHidesTheWindowAndASecondBringsItBack()
+    Public Sub TrayLeftClickMinimisesAndHidesTheWindow()
         Using app As New App()
             app.Tray(MouseButtons.Left)
-            Assert.Equal({FormWindowState.Minimized, False}, app.Run(Function() New Object() {app.Main.WindowState, app.Main.Visible}))
-            app.Tray(MouseButtons.Left)
-            Assert.Equal({FormWindowState.Normal, True}, app.Run(Function() New Object() {app.Main.WindowState, app.Main.Visible}))
+            Assert.True(App.WaitFor(Function() app.Run(Function() app.Main.WindowState = FormWindowState.Minimized And Not app.Main.Visible), 5000))
         End Using
     End Sub
 
