@@ -52,12 +52,23 @@ Namespace Microsoft.Web.WebView2.WinForms
             Navigate(False)
         End Sub
 
-        ' Loads Source off the UI thread, following redirects, and posts the events back.
+        ' Loads Source off the UI thread, following redirects, and posts the events back. As in a
+        ' browser, the load starts once the window's message loop runs (a dialog that closes
+        ' itself on an early event would not close under Mono before its loop has started).
         Private Sub Navigate(raiseFirst As Boolean)
             Me._Load += 1
             Dim id As Integer = Me._Load
             Dim address As Uri = _Source
             If raiseFirst Then PostSourceChanged(id, address)
+            Dim start As EventHandler = Nothing
+            start = Sub(sender, e)
+                        RemoveHandler Application.Idle, start
+                        Load(id, address)
+                    End Sub
+            AddHandler Application.Idle, start
+        End Sub
+
+        Private Sub Load(id As Integer, address As Uri)
             Task.Run(
                 Sub()
                     Dim ok As Boolean = False

@@ -49,7 +49,7 @@ Public Class DialogTests
             Dim closed = app.Later(Sub() app.Main.msiOption.PerformClick())
             Assert.True(App.WaitFor(Function() app.Find(Of fOption)() IsNot Nothing))
             Dim options = app.Find(Of fOption)()
-            app.Run(Sub() options.LogoutButton.PerformClick())
+            app.Later(Sub() options.LogoutButton.PerformClick())
             ' fLogout closes when the site sends the logout page back to https://radiko.jp/.
             Assert.True(App.WaitFor(closed, 15000))
             Assert.Equal(MainWindowTests.Tokyo, app.Buttons())
