@@ -36,7 +36,6 @@ Partial Class fLoginCheck
         Me.WebView1.Name = "WebView1"
         Me.WebView1.Size = New System.Drawing.Size(300, 80)
         Me.WebView1.TabIndex = 1
-        Me.WebView1.Visible = False
         Me.WebView1.ZoomFactor = 1.0R
         '
         'Label1
