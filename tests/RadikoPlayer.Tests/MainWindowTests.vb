@@ -57,7 +57,8 @@ Public Class MainWindowTests
             Assert.Equal("TBSラジオ " & "日月火水木金土".Chars(Now.AddHours(-5).DayOfWeek) & "曜担当", label("Label12"))
             ' The programme shown is the one on air now.
             Dim times = label("Label13").Split("-"c)
-            Assert.InRange(Now.ToString("HH:mm"), times(0), If(times(1) > times(0), times(1), "24:00"))
+            Dim clock = Now.ToString("HH:mm")
+            Assert.True(If(times(0) < times(1), times(0) <= clock And clock < times(1), times(0) <= clock Or clock < times(1)), label("Label13"))
             Assert.Equal("【TBSラジオ】" & vbNewLine & label("Label11") & vbNewLine & label("Label12"), app.Run(Function() app.Main.NotifyIcon1.Text))
         End Using
     End Sub
