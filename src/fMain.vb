@@ -16,6 +16,7 @@ Public Class fMain
     Public login_state As Boolean
 
     Private argWindowState As Integer
+    Private lastWindowState As FormWindowState
 
     Private _Area As String = ""
     Private _Station As String = ""
@@ -300,9 +301,11 @@ Public Class fMain
     End Sub
     Private Sub fMain_SizeChanged(sender As System.Object, e As System.EventArgs) Handles MyBase.SizeChanged
         '最小化でシステムトレイに隠すようにする
-        If Me.WindowState = FormWindowState.Minimized Then
+        ' Only the change to Minimized hides it: a minimized window shown again from the tray stays.
+        If Me.WindowState = FormWindowState.Minimized And Me.lastWindowState <> FormWindowState.Minimized Then
             Me.Visible = False
         End If
+        Me.lastWindowState = Me.WindowState
     End Sub
     Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
         ' Masking with KeyCode drops the modifier bits, so Shift+Space still toggles playback. The

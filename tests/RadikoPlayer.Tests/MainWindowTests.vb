@@ -164,10 +164,12 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub TrayLeftClickMinimisesAndHidesTheWindow()
+    Public Sub TrayLeftClickHidesTheWindowAndASecondBringsItBack()
         Using app As New App()
             app.Tray(MouseButtons.Left)
             Assert.True(App.WaitFor(Function() app.Run(Function() app.Main.WindowState = FormWindowState.Minimized And Not app.Main.Visible), 5000))
+            app.Tray(MouseButtons.Left)
+            Assert.True(App.WaitFor(Function() app.Run(Function() app.Main.WindowState = FormWindowState.Normal And app.Main.Visible), 5000))
         End Using
     End Sub
 

@@ -8,7 +8,7 @@ Public Class TrayMenuTests
     <InlineData(1, "ロゴを表示", 2)>
     <InlineData(2, "局名とロゴを表示", 3)>
     <InlineData(3, "局名を表示", 1)>
-    Public Sub PopUpListsStationsAndCommandsPlaysTheClickedStationAndSwitchesTheMode(mode As Integer, switch As String, newMode As Integer)
+    Public Sub PopUpListsStationsAndCommandsPlaysTheClickedStationSwitchesTheModeAndOpensTheWindow(mode As Integer, switch As String, newMode As Integer)
         Using app As New App("NotifyMode=" & mode)
             app.Tray(MouseButtons.Right)
             Dim menu As Form = app.Run(Function() Application.OpenForms("fNotify" & mode))
@@ -28,6 +28,16 @@ Public Class TrayMenuTests
             app.Run(Sub() App.Call(menu, "ContextMenuStrip1_ItemClicked", strip, New ToolStripItemClickedEventArgs(strip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = switch))))
             Assert.Equal(newMode, mMain.NotifyMode)
             Assert.NotNull(app.Run(Function() Application.OpenForms("fNotify" & newMode)))
+
+            ' "RadikoPlayer を開く" brings back the window hidden in the tray.
+            app.Run(Sub() Application.OpenForms("fNotify" & newMode).Close())
+            app.Tray(MouseButtons.Left)
+            Assert.True(App.WaitFor(Function() app.Run(Function() Not app.Main.Visible), 5000))
+            app.Tray(MouseButtons.Right)
+            menu = app.Run(Function() Application.OpenForms("fNotify" & newMode))
+            Dim open = app.Run(Function() CType(App.Get(menu, "FlowLayoutPanel1"), Control).Controls.Cast(Of Control).First(Function(c) c.Name = "開く"))
+            app.Run(Sub() App.Call(open, "OnClick", EventArgs.Empty))
+            Assert.True(App.WaitFor(Function() app.Run(Function() app.Main.WindowState = FormWindowState.Normal And app.Main.Visible), 5000))
         End Using
     End Sub
 
