@@ -121,8 +121,9 @@ Module mMain
         Dim Right As Integer
         Dim Bottom As Integer
     End Structure
+    ' An Ansi Declare calls its Alias by that exact name, and user32 exports only FindWindowA/W.
     ' LPStr is what an Ansi Declare passes on Windows; Mono's default VB string marshalling fails on Nothing.
-    Private Declare Function FindWindow Lib "user32.dll" Alias "FindWindow" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpClassName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpWindowName As String) As IntPtr
+    Private Declare Function FindWindow Lib "user32.dll" Alias "FindWindowA" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpClassName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpWindowName As String) As IntPtr
     Private Declare Function GetWindowRect Lib "user32.dll" Alias "GetWindowRect" (ByVal hwnd As IntPtr, ByRef lpRect As RECT) As Integer
 
     Public Function GetForm(Name As String) As Form

@@ -1,12 +1,12 @@
 /* Stand-in for the Windows user32.dll, used only off Windows under Mono (mapped by dllmap):
-   FindWindow knows only the taskbar ("Shell_TrayWnd"); GetWindowRect gives it as a 40-pixel bar
-   along the bottom of the X screen ($DISPLAY). */
+   FindWindowA (user32 has no plain FindWindow) knows only the taskbar ("Shell_TrayWnd");
+   GetWindowRect gives it as a 40-pixel bar along the bottom of the X screen ($DISPLAY). */
 #include <strings.h>
 #include <X11/Xlib.h>
 
 #define TRAY ((void *)1)
 
-void *FindWindow(const char *cls, const char *name)
+void *FindWindowA(const char *cls, const char *name)
 {
     return cls && strcasecmp(cls, "Shell_TrayWnd") == 0 ? TRAY : 0;
 }
