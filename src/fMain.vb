@@ -272,7 +272,7 @@ Public Class fMain
             Me.WindowState = FormWindowState.Minimized
         End If
     End Sub
-    Private Sub fMain_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub fMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' The station playing at close becomes AutoStationId before the settings are written.
         AutoStationId = Station
         PutIni("Settings", "WindowLeft", WindowLeft, IniFile)

@@ -107,14 +107,20 @@ Friend Class App
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' Mono leaves the pop-ups open when their owner closes, as Windows does not.
+        Quit(Sub()
+                 Array.ForEach(Main.OwnedForms, Sub(f) f.Close())
+                 Main.Close()
+             End Sub)
+    End Sub
+
+    ''' <summary>Ends the program with these steps on the UI thread, unless it has ended already.</summary>
+    Public Sub Quit(steps As Action)
+        If ended.IsSet Then Return
         ' Under Mono, DoEvents takes the quit message of a window closed while Timer4 polls the
         ' page, and the program would not end: the window is closed once Timer4 is done.
         Assert.True(WaitFor(Function() Run(Function() Not Main.Timer4.Enabled And Not New StackTrace().ToString().Contains("Timer4_Tick"))))
-        ' Mono leaves the pop-ups open when their owner closes, as Windows does not.
-        Later(Sub()
-                  Array.ForEach(Main.OwnedForms, Sub(f) f.Close())
-                  Main.Close()
-              End Sub)
+        Later(steps)
         Assert.True(ended.Wait(10000), "the program did not end")
     End Sub
 End Class

@@ -33,4 +33,15 @@ Public Class SettingsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub QuittingThroughTheStationMenuWritesTheStationPlayingAsStartUpStation()
+        Using app As New App("AutoStationId=TBS")
+            Dim menu = app.Main.msiChoiceStation
+            Dim choose = Sub(item As ToolStripItem) App.Call(app.Main, "msiChoiceStation_DropDownItemClicked", menu, New ToolStripItemClickedEventArgs(item))
+            app.Run(Sub() choose(menu.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Tag = "LFR")))
+            app.Quit(Sub() choose(menu.DropDownItems("msi終了")))
+        End Using
+        Assert.Equal("LFR", GetIni("Settings", "AutoStationId", "", App.IniPath))
+    End Sub
+
 End Class
