@@ -62,6 +62,10 @@ Namespace Microsoft.Web.WebView2.WinForms
             If raiseFirst Then PostSourceChanged(id, address)
             Dim start As EventHandler = Nothing
             start = Sub(sender, e)
+                        ' Mono ignores a form's Close while another modal form is active, so a dialog
+                        ' opened from a dialog loads once the window manager has activated it.
+                        Dim active As Form = Form.ActiveForm
+                        If active IsNot Nothing AndAlso active.Modal AndAlso active IsNot Me.FindForm() Then Return
                         RemoveHandler Application.Idle, start
                         Load(id, address)
                     End Sub
