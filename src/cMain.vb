@@ -124,6 +124,8 @@ Public Class cMain
             WindowHeight = frm.Height
         End If
         Application.Run(frm)
+        ' The mutex is kept until the program ends: once it is collected, a second copy could run.
+        GC.KeepAlive(mu)
 
     End Sub
 

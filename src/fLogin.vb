@@ -2,7 +2,6 @@ Public Class fLogin
 
     Private Sub fLogin_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         InitializeAsync()
-        WebView1.Source = New Uri("https://radiko.jp/ap/member/login/login_page")
     End Sub
 
     Private Sub WebView1_SourceChanged(sender As Object, e As Microsoft.Web.WebView2.Core.CoreWebView2SourceChangedEventArgs) Handles WebView1.SourceChanged
@@ -17,13 +16,15 @@ Public Class fLogin
 
     ''' <summary>
     ''' Uses CacheDir as the browser data folder, so the login is stored in the session that the
-    ''' main window and fLoginCheck use.
+    ''' main window and fLoginCheck use. The page is opened after that, as a Source set before
+    ''' would start the default folder.
     ''' </summary>
     Private Async Sub InitializeAsync()
 
         '環境設定
         Dim envOption = Await Microsoft.Web.WebView2.Core.CoreWebView2Environment.CreateAsync(Nothing, CacheDir)
         Await WebView1.EnsureCoreWebView2Async(envOption)
+        WebView1.Source = New Uri("https://radiko.jp/ap/member/login/login_page")
 
     End Sub
 End Class

@@ -13,7 +13,6 @@ Public Class fLoginCheck
         fMain = Me.Owner
         sw.Start()
         InitializeAsync()
-        WebView1.Source = New Uri("https://radiko.jp/")
     End Sub
 
     Private Sub WebView1_NavigationCompleted(sender As Object, e As Microsoft.Web.WebView2.Core.CoreWebView2NavigationCompletedEventArgs) Handles WebView1.NavigationCompleted
@@ -52,5 +51,7 @@ Public Class fLoginCheck
     Private Async Sub InitializeAsync()
         Dim envOption = Await Microsoft.Web.WebView2.Core.CoreWebView2Environment.CreateAsync(Nothing, CacheDir)
         Await WebView1.EnsureCoreWebView2Async(envOption)
+        ' The page is opened after this, as a Source set before would start the default folder.
+        WebView1.Source = New Uri("https://radiko.jp/")
     End Sub
 End Class

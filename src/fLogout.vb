@@ -2,7 +2,6 @@ Public Class fLogout
 
     Private Sub fLogout_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         InitializeAsync()
-        WebView1.Source = New Uri("https://radiko.jp/member/logout/complete")
     End Sub
 
     Private Sub WebView1_SourceChanged(sender As Object, e As Microsoft.Web.WebView2.Core.CoreWebView2SourceChangedEventArgs) Handles WebView1.SourceChanged
@@ -17,7 +16,8 @@ Public Class fLogout
 
     ''' <summary>
     ''' Uses CacheDir as the browser data folder, so the logout acts on the session the app stored
-    ''' there.
+    ''' there. The page is opened after that, as a Source set before would start the default
+    ''' folder.
     ''' </summary>
     Private Async Sub InitializeAsync()
 
@@ -26,6 +26,7 @@ Public Class fLogout
 
 
         Await WebView1.EnsureCoreWebView2Async(envOption)
+        WebView1.Source = New Uri("https://radiko.jp/member/logout/complete")
 
 
     End Sub

@@ -227,7 +227,6 @@ Public Class fMain
         ' The view stays off screen while the page loads. The real Left is kept in Tag and put
         ' back at the end of Timer4_Tick, which must keep reading it from Tag.
         Me.WebView1.Left = -10000
-        Me.WebView1.Source = New Uri("https://radiko.jp/#!/live/JOAK-FM")
         '====================================================================================
         'エリア情報の取得
         '====================================================================================
@@ -675,8 +674,10 @@ Public Class fMain
         'キャッシュを別のフォルダに格納する
         Dim env As Microsoft.Web.WebView2.Core.CoreWebView2Environment = Await Microsoft.Web.WebView2.Core.CoreWebView2Environment.CreateAsync(Nothing, CacheDir, Nothing)
         ' This environment keeps the browser cache under CacheDir. InitializeAsync is not awaited,
-        ' so fMain_Load goes on before it finishes.
+        ' so fMain_Load goes on before it finishes, and the first page is opened here: a Source set
+        ' before this would start the browser with the default environment.
         Await WebView1.EnsureCoreWebView2Async(env)
+        Me.WebView1.Source = New Uri("https://radiko.jp/#!/live/JOAK-FM")
     End Sub
     Private Async Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
         Me.Timer2.Stop()

@@ -1,5 +1,7 @@
 ' Stand-in for the Microsoft.Web.WebView2 package (WinForms WebView2 control), used only off Windows.
-' It shows a blank page, loads each address with WebRequest and runs no scripts.
+' It shows a blank page, loads each address with WebRequest and runs no scripts. As WebView2 does,
+' it starts its browser (and data folder) on EnsureCoreWebView2Async, or with the default
+' environment on the first Source, and then refuses another environment.
 Imports System.Net
 Imports System.Threading
 Imports Microsoft.Web.WebView2.Core
@@ -19,6 +21,7 @@ Namespace Microsoft.Web.WebView2.WinForms
         Private _Source As Uri
         Private _Load As Integer    ' number of the latest load; older loads raise nothing
         Private _Context As SynchronizationContext
+        Private _Environment As CoreWebView2Environment
 
         Public Sub New()
             Me.BackColor = Color.White
@@ -39,6 +42,7 @@ Namespace Microsoft.Web.WebView2.WinForms
                     _Source.GetLeftPart(UriPartial.Query) = value.GetLeftPart(UriPartial.Query)
                 _Source = value
                 Me._Context = SynchronizationContext.Current
+                If _Environment Is Nothing Then EnsureCoreWebView2Async()
                 If sameDoc Then
                     Me._Context.Post(Sub(s) RaiseEvent SourceChanged(Me, New CoreWebView2SourceChangedEventArgs), Nothing)
                 Else
@@ -120,6 +124,13 @@ Namespace Microsoft.Web.WebView2.WinForms
         End Function
 
         Public Function EnsureCoreWebView2Async(Optional environment As CoreWebView2Environment = Nothing) As Task
+            If _Environment Is Nothing Then
+                ' The default data folder is the program's file name with ".WebView2", beside it.
+                _Environment = If(environment, New CoreWebView2Environment(Application.ExecutablePath & ".WebView2"))
+                IO.Directory.CreateDirectory(_Environment.UserDataFolder)
+            ElseIf environment IsNot Nothing AndAlso environment IsNot _Environment Then
+                Throw New ArgumentException("WebView2 was already initialized with a different CoreWebView2Environment.")
+            End If
             Return Task.CompletedTask
         End Function
     End Class
@@ -129,12 +140,13 @@ Namespace Microsoft.Web.WebView2.Core
     Public Class CoreWebView2Environment
         Public ReadOnly Property UserDataFolder As String
 
-        Private Sub New(userDataFolder As String)
+        Friend Sub New(userDataFolder As String)
             Me.UserDataFolder = userDataFolder
         End Sub
 
         Public Shared Function CreateAsync(Optional browserExecutableFolder As String = Nothing, Optional userDataFolder As String = Nothing, Optional options As CoreWebView2EnvironmentOptions = Nothing) As Task(Of CoreWebView2Environment)
-            Return Task.FromResult(New CoreWebView2Environment(userDataFolder))
+            ' Starting the browser takes a while: the task ends later, on another thread.
+            Return Task.Run(Function() New CoreWebView2Environment(userDataFolder))
         End Function
     End Class
 

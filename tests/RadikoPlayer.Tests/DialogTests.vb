@@ -49,9 +49,13 @@ Public Class DialogTests
             Dim closed = app.Later(Sub() app.Main.msiOption.PerformClick())
             Assert.True(App.WaitFor(Function() app.Find(Of fOption)() IsNot Nothing))
             Dim options = app.Find(Of fOption)()
+            Dim cache = Path.Combine(App.Data, "RadikoPlayer", "WebView2Cache")
+            Directory.Delete(cache, True)
             app.Later(Sub() options.LogoutButton.PerformClick())
             ' fLogout closes when the site sends the logout page back to https://radiko.jp/.
             Assert.True(App.WaitFor(closed, 15000))
+            ' Its browser has the data of the cache folder, where the session is kept.
+            Assert.True(Directory.Exists(cache), "the logout page was not opened with the cache folder")
             Assert.Equal(MainWindowTests.Tokyo, app.Buttons())
             Assert.Equal({"", ""}, {app.Run(Function() app.Main.Station), mMain.RegionId})
         End Using

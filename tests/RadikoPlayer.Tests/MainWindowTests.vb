@@ -28,11 +28,21 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub StartShowsTheAreaItsRegionsAndOneButtonAndMenuEntryPerStation()
+        Dim cache = Path.Combine(App.Data, "RadikoPlayer", "WebView2Cache")
+        If Directory.Exists(cache) Then Directory.Delete(cache, True)
         Using app As New App()
+            ' The browser starts with its data in the program's cache folder.
+            Assert.True(App.WaitFor(Function() Directory.Exists(cache)), "the browser's data is not in the cache folder")
             Assert.Equal("TOKYO", app.Run(Function() app.Main.Label1.Text))
             Assert.Equal({"TOKYO", "北海道・東北", "関東", "近畿"}, app.Run(Function() app.Main.msiChoiceArea.DropDownItems.OfType(Of ToolStripMenuItem).Select(Function(i) i.Text).ToArray()))
             Assert.Equal(Tokyo, app.Buttons())
             Assert.Equal(Tokyo, app.Run(Function() app.Main.msiChoiceStation.DropDownItems.OfType(Of ToolStripMenuItem).Where(Function(i) i.Name = "").Select(Function(i) CStr(i.Tag)).ToArray()))
+            ' A second copy, started once a collection has run, ends at once.
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+            Dim second As New Thread(AddressOf cMain.Main) With {.IsBackground = True}
+            second.Start()
+            Assert.True(second.Join(5000), "a second copy runs")
         End Using
     End Sub
 
