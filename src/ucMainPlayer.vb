@@ -319,7 +319,7 @@ Public Class ucMainPlayer
             Catch
             End Try
             Timer3.Tag -= 1
-            If Timer3.Tag = 0 Then Timer1.Stop()
+            If Timer3.Tag = 0 Then Timer3.Stop()
         Else '////////////////////////////////// らじるらじるの場合
             Try
                 If WebBrowser1.Document.GetElementById("_apIfr0") Is Nothing = False Then
@@ -342,7 +342,7 @@ Public Class ucMainPlayer
                     windowFrame.Document.GetElementById("hlsPlay").InvokeMember("click")
                 Catch
                 End Try
-                Timer1.Stop()
+                Timer3.Stop()
             End If
         End If
     End Sub
