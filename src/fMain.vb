@@ -369,21 +369,25 @@ Public Class fMain
             Me.Timer2.Start()
             Me.Timer3.Interval = 500
             Me.Timer3.Start()
-            'コマンドラインに放送局のIDがあれば
-            If My.Application.CommandLineArgs.Count >= 1 Then
-                Dim mStationID As String = My.Application.CommandLineArgs.Item(0)
-                If mStationID.Length > 0 Then
-                    Me.Timer7.Tag = mStationID
-                    Me.Timer7.Interval = 500
-                    Me.Timer7.Start()
-                End If
-            Else
-                'AutoStation=TrueならAutoStationIdに登録されているidの放送局を再生する
-                If AutoStation Then
-                    If AutoStationId.Length > 0 Then
-                        Me.Timer7.Tag = AutoStationId
+            ' The start-up station is only for a window with no station yet, so a later full load
+            ' (the reload after a premium login) keeps the station the user chose.
+            If _Station = "" Then
+                'コマンドラインに放送局のIDがあれば
+                If My.Application.CommandLineArgs.Count >= 1 Then
+                    Dim mStationID As String = My.Application.CommandLineArgs.Item(0)
+                    If mStationID.Length > 0 Then
+                        Me.Timer7.Tag = mStationID
                         Me.Timer7.Interval = 500
                         Me.Timer7.Start()
+                    End If
+                Else
+                    'AutoStation=TrueならAutoStationIdに登録されているidの放送局を再生する
+                    If AutoStation Then
+                        If AutoStationId.Length > 0 Then
+                            Me.Timer7.Tag = AutoStationId
+                            Me.Timer7.Interval = 500
+                            Me.Timer7.Start()
+                        End If
                     End If
                 End If
             End If
