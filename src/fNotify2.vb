@@ -22,6 +22,7 @@ Public Class fNotify2
         ia.SetColorMatrix(cm)
         g.DrawImage(img, New Rectangle(0, 0, img.Width, img.Height), 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, ia)
         g.Dispose()
+        ia.Dispose()
         Return bmp
     End Function
     Private Sub SetMenuChannel()
@@ -137,18 +138,22 @@ Public Class fNotify2
     End Sub
 
     Private Sub PictureBox1_MouseEnter(sender As Object, e As EventArgs) Handles PictureBox1.MouseEnter
+        Me.PictureBox1.Image?.Dispose()
         Me.PictureBox1.Image = CreateTranslucentImage(My.Resources.setting, 0.8)
     End Sub
 
     Private Sub PictureBox1_MouseLeave(sender As Object, e As EventArgs) Handles PictureBox1.MouseLeave
+        Me.PictureBox1.Image?.Dispose()
         Me.PictureBox1.Image = CreateTranslucentImage(My.Resources.setting, 0.6)
     End Sub
 
     Private Sub PictureBox1_MouseDown(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseDown
+        Me.PictureBox1.Image?.Dispose()
         Me.PictureBox1.Image = CreateTranslucentImage(My.Resources.setting, 1)
     End Sub
 
     Private Sub PictureBox1_MouseUp(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseUp
+        Me.PictureBox1.Image?.Dispose()
         Me.PictureBox1.Image = CreateTranslucentImage(My.Resources.setting, 0.8)
     End Sub
 

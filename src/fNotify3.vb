@@ -22,6 +22,7 @@ Public Class fNotify3
                 0, 0, img.Width, img.Height,
                 GraphicsUnit.Pixel, ia)
         g.Dispose()
+        ia.Dispose()
         Return bmp
     End Function
 
@@ -153,18 +154,22 @@ Public Class fNotify3
     End Sub
 
     Private Sub PictureBox1_MouseEnter(sender As Object, e As EventArgs) Handles PictureBox1.MouseEnter
+        PictureBox1.Image?.Dispose()
         PictureBox1.Image = CreateTranslucentImage(My.Resources.setting, 0.8)
     End Sub
 
     Private Sub PictureBox1_MouseLeave(sender As Object, e As EventArgs) Handles PictureBox1.MouseLeave
+        PictureBox1.Image?.Dispose()
         PictureBox1.Image = CreateTranslucentImage(My.Resources.setting, 0.6)
     End Sub
 
     Private Sub PictureBox1_MouseDown(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseDown
+        PictureBox1.Image?.Dispose()
         PictureBox1.Image = CreateTranslucentImage(My.Resources.setting, 1.0)
     End Sub
 
     Private Sub PictureBox1_MouseUp(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseUp
+        PictureBox1.Image?.Dispose()
         PictureBox1.Image = CreateTranslucentImage(My.Resources.setting, 0.8)
     End Sub
 
