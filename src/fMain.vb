@@ -180,10 +180,10 @@ Public Class fMain
             Me.Timer2.Start()
             'ロゴを更新
             Try
-                Dim imgStream As System.IO.Stream = mMain.WebResponseStream("https://radiko.jp/v2/static/station/logo/" & _Station & "/172x40.png", 5000)
-                Dim bmp As New Bitmap(imgStream)
-                imgStream.Close()
-                Me.PictureBox11.Image = bmp
+                Using imgStream As System.IO.Stream = mMain.WebResponseStream("https://radiko.jp/v2/static/station/logo/" & _Station & "/172x40.png", 5000)
+                    Dim bmp As New Bitmap(imgStream)
+                    Me.PictureBox11.Image = bmp
+                End Using
                 Me.PictureBox11.Tag = "https://radiko.jp/#!/live/" & _Station
             Catch ex As Exception
                 Me.PictureBox11.Image = Nothing
@@ -408,13 +408,13 @@ Public Class fMain
             If _Station.Length > 0 Then
                 ' The date in the schedule URL is taken five hours back, so from 00:00 to 04:59
                 ' the previous day's file is requested. At 03:30 on the 2nd the path uses the 1st.
-                Dim carenderStream As System.IO.Stream = mMain.WebResponseStream("https://radiko.jp/v3/program/station/date/" & Now.AddHours(-5).ToString("yyyyMMdd") & "/" & _Station & ".xml", 5000)
                 Dim xmlDoc As New System.Xml.XmlDocument
                 ' With no resolver, DTDs and external entities in the downloaded XML are not
                 ' fetched.
                 xmlDoc.XmlResolver = Nothing
-                xmlDoc.Load(carenderStream)
-                carenderStream.Close()
+                Using carenderStream As System.IO.Stream = mMain.WebResponseStream("https://radiko.jp/v3/program/station/date/" & Now.AddHours(-5).ToString("yyyyMMdd") & "/" & _Station & ".xml", 5000)
+                    xmlDoc.Load(carenderStream)
+                End Using
                 For Each station As System.Xml.XmlElement In xmlDoc.GetElementsByTagName("station")
                     If station.GetAttribute("id").ToString = _Station Then
                         Dim nowTimeStr As String = Now.ToString("yyyyMMddHHmmss")
@@ -427,10 +427,10 @@ Public Class fMain
                             If ft <= nowTimeStr And nowTimeStr < ts Then
                                 Dim imageUri As String = mProg.SelectSingleNode("img").InnerText
                                 Try
-                                    Dim imgStream As System.IO.Stream = mMain.WebResponseStream(imageUri, 5000)
-                                    Dim bmp As New Bitmap(imgStream)
-                                    imgStream.Close()
-                                    Me.PictureBox12.Image = bmp
+                                    Using imgStream As System.IO.Stream = mMain.WebResponseStream(imageUri, 5000)
+                                        Dim bmp As New Bitmap(imgStream)
+                                        Me.PictureBox12.Image = bmp
+                                    End Using
                                     Me.PictureBox12.Tag = mProg.SelectSingleNode("url").InnerText
                                 Catch ex As Exception
                                     Me.PictureBox12.Image = Nothing

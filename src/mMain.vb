@@ -226,11 +226,10 @@ Module mMain
             ' A Nothing stream makes the reader throw, and the outer Catch swallows that, so a
             ' failed check shows nothing.
             Dim ret_stream As Stream = WebResponseStream("https://www.vendor.example/verinfo_rp.htm")
-            Dim sr = New StreamReader(ret_stream, Encoding.UTF8)
-            Dim html As String = sr.ReadToEnd()
-
-            sr.Close()
-            ret_stream.Close()
+            Dim html As String
+            Using sr = New StreamReader(ret_stream, Encoding.UTF8)
+                html = sr.ReadToEnd()
+            End Using
 
             rec_pos = html.IndexOf("<div id=""version"">")
 
@@ -272,11 +271,10 @@ Module mMain
             Dim rec_pos As Integer
             Dim end_pos As Integer
             Dim ret_stream As Stream = WebResponseStream("https://radiko.jp/area")
-            Dim sr = New StreamReader(ret_stream, Encoding.UTF8)
-            Dim html As String = sr.ReadToEnd()
-
-            sr.Close()
-            ret_stream.Close()
+            Dim html As String
+            Using sr = New StreamReader(ret_stream, Encoding.UTF8)
+                html = sr.ReadToEnd()
+            End Using
 
             ' The first class attribute in the page is taken as the area id.
             rec_pos = html.IndexOf("<span class=""")
@@ -328,10 +326,10 @@ Module mMain
             ' Cleared before fetching, so on failure the list is left empty or partly filled.
             region_list.Clear()
 
-            Dim ret_stream As Stream = WebResponseStream("https://radiko.jp/v2/station/region/full.xml")
             Dim doc As New XmlDocument
-            doc.Load(ret_stream)
-            ret_stream.Close()
+            Using ret_stream As Stream = WebResponseStream("https://radiko.jp/v2/station/region/full.xml")
+                doc.Load(ret_stream)
+            End Using
 
             ' Each <stations> element is one region; its attributes give the id and name.
             For Each elem As XmlElement In doc.GetElementsByTagName("stations")
@@ -364,10 +362,10 @@ Module mMain
 
             station_list.Clear()
 
-            Dim ret_stream As Stream = WebResponseStream("https://radiko.jp/v2/station/list/" & area_id & ".xml")
             Dim doc As New XmlDocument
-            doc.Load(ret_stream)
-            ret_stream.Close()
+            Using ret_stream As Stream = WebResponseStream("https://radiko.jp/v2/station/list/" & area_id & ".xml")
+                doc.Load(ret_stream)
+            End Using
 
             For Each elem As XmlElement In doc.GetElementsByTagName("station")
 
@@ -378,9 +376,9 @@ Module mMain
 
                 ' A logo that fails to load leaves image as Nothing but keeps the station.
                 Try
-                    Dim ret_stream_img As Stream = WebResponseStream("https://radiko.jp/v2/static/station/logo/" & id & "/124x40.png")
-                    image = New Bitmap(ret_stream_img)
-                    ret_stream_img.Close()
+                    Using ret_stream_img As Stream = WebResponseStream("https://radiko.jp/v2/static/station/logo/" & id & "/124x40.png")
+                        image = New Bitmap(ret_stream_img)
+                    End Using
                 Catch
                     image = Nothing
                 End Try
@@ -415,10 +413,10 @@ Module mMain
 
             station_list.Clear()
 
-            Dim ret_stream As Stream = WebResponseStream("https://radiko.jp/v2/station/region/full.xml")
             Dim doc As New XmlDocument
-            doc.Load(ret_stream)
-            ret_stream.Close()
+            Using ret_stream As Stream = WebResponseStream("https://radiko.jp/v2/station/region/full.xml")
+                doc.Load(ret_stream)
+            End Using
 
             For Each elem_stations As XmlElement In doc.GetElementsByTagName("stations")
 
@@ -437,9 +435,9 @@ Module mMain
                         End If
 
                         Try
-                            Dim ret_stream_img As Stream = WebResponseStream("https://radiko.jp/v2/static/station/logo/" & id & "/124x40.png")
-                            image = New Bitmap(ret_stream_img)
-                            ret_stream_img.Close()
+                            Using ret_stream_img As Stream = WebResponseStream("https://radiko.jp/v2/static/station/logo/" & id & "/124x40.png")
+                                image = New Bitmap(ret_stream_img)
+                            End Using
                         Catch
                             image = Nothing
                         End Try

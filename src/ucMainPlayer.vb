@@ -101,10 +101,10 @@ Public Class ucMainPlayer
                 Me.Timer3.Tag = 100
                 Me.Timer3.Start()
                 Try
-                    Dim repstream As IO.Stream = WebResponseStream("http://radiko.jp/v2/static/station/logo/" & _Station & "/172x40.png", 15000)
-                    Dim bmp As New Bitmap(repstream)
-                    repstream.Close()
-                    Me.PictureBox1.Image = bmp
+                    Using repstream As IO.Stream = WebResponseStream("http://radiko.jp/v2/static/station/logo/" & _Station & "/172x40.png", 15000)
+                        Dim bmp As New Bitmap(repstream)
+                        Me.PictureBox1.Image = bmp
+                    End Using
                 Catch
                     Me.PictureBox1.Image = Nothing
                 End Try
@@ -124,11 +124,12 @@ Public Class ucMainPlayer
                 Me.Timer3.Tag = 100
                 Me.Timer3.Start()
                 Try
-                    Dim repstream As IO.Stream = WebResponseStream("http://www.nhk.or.jp/common/img/media/" & _Station.Replace("radiru_", "").Replace("r3", "fm") & "-100x50.png", 15000)
-                    Dim bmp As New Bitmap(repstream)
-                    repstream.Close()
-                    Me.PictureBox1.Image = bmp
+                    Using repstream As IO.Stream = WebResponseStream("http://www.nhk.or.jp/common/img/media/" & _Station.Replace("radiru_", "").Replace("r3", "fm") & "-100x50.png", 15000)
+                        Dim bmp As New Bitmap(repstream)
+                        Me.PictureBox1.Image = bmp
+                    End Using
                 Catch
+                    Me.PictureBox1.Image = Nothing
                 End Try
             End If
         End If
@@ -206,10 +207,10 @@ Public Class ucMainPlayer
         Timer2.Stop()
         Try
             If _Station Like "radiru_*" = False Then '////////////////////////////////// radikoの場合
-                Dim repstream As IO.Stream = WebResponseStream("http://radiko.jp/v2/api/program/station/today?station_id=" & _Station, 15000)
                 Dim rep As New Xml.XmlDocument
-                rep.Load(repstream)
-                repstream.Close()
+                Using repstream As IO.Stream = WebResponseStream("http://radiko.jp/v2/api/program/station/today?station_id=" & _Station, 15000)
+                    rep.Load(repstream)
+                End Using
                 stName = rep.GetElementsByTagName("name").Item(0).InnerText
                 Dim nowstr As String = Now.ToString("yyyyMMddHHmmss")
                 For Each prog As Xml.XmlElement In rep.GetElementsByTagName("prog")
@@ -232,10 +233,10 @@ Public Class ucMainPlayer
             Else '////////////////////////////////// らじるらじるの場合
                 Dim fm As fMain = CType(GetForm("fMain"), fMain)
                 Dim repstream As IO.Stream = WebResponseStream("http://www.program-data.example/radiko/" & fm.Radiru_Area & "/" & _Station.Substring(7) & ".json", 15000)
-                Dim sr As New IO.StreamReader(repstream, System.Text.Encoding.UTF8)
-                Dim rep As Object = Newtonsoft.Json.JsonConvert.DeserializeObject(sr.ReadToEnd)
-                sr.Close()
-                repstream.Close()
+                Dim rep As Object
+                Using sr As New IO.StreamReader(repstream, System.Text.Encoding.UTF8)
+                    rep = Newtonsoft.Json.JsonConvert.DeserializeObject(sr.ReadToEnd)
+                End Using
                 Select Case _Station
                     Case "radiru_r1"
                         stName = "NHKラジオ第1"
