@@ -5,7 +5,7 @@ Partial Public NotInheritable Class fAboutBox
     ''' Minor is padded to two digits and build/revision are dropped: version 2.5.1 shows "Version
     ''' 2.05".
     ''' </summary>
-    Private Sub AboutBox_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub fAboutBox_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'アプリケーション名
         LabelProductName.Text = My.Application.Info.ProductName
         ' バージョン情報を LabelVersion.Text に文字列書式を使用して設定します。

@@ -230,7 +230,7 @@ Public Class fMain
         '====================================================================================
         'エリア情報の取得
         '====================================================================================
-        If GetAriaInfo(area_id, area_name) = False Then
+        If GetAreaInfo(area_id, area_name) = False Then
             Me.NotifyIcon1.BalloonTipIcon = ToolTipIcon.Error
             Me.NotifyIcon1.BalloonTipTitle = "RadikoPlayer"
             Me.NotifyIcon1.BalloonTipText = "エリアの情報が取得できませんでした。" & vbNewLine &
@@ -412,8 +412,8 @@ Public Class fMain
                 ' With no resolver, DTDs and external entities in the downloaded XML are not
                 ' fetched.
                 xmlDoc.XmlResolver = Nothing
-                Using carenderStream As System.IO.Stream = mMain.WebResponseStream("https://radiko.jp/v3/program/station/date/" & Now.AddHours(-5).ToString("yyyyMMdd") & "/" & _Station & ".xml", 5000)
-                    xmlDoc.Load(carenderStream)
+                Using calendarStream As System.IO.Stream = mMain.WebResponseStream("https://radiko.jp/v3/program/station/date/" & Now.AddHours(-5).ToString("yyyyMMdd") & "/" & _Station & ".xml", 5000)
+                    xmlDoc.Load(calendarStream)
                 End Using
                 For Each station As System.Xml.XmlElement In xmlDoc.GetElementsByTagName("station")
                     If station.GetAttribute("id").ToString = _Station Then

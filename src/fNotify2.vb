@@ -126,7 +126,7 @@ Public Class fNotify2
         If Me.Top + Me.Height > rcArea.Top + rcArea.Height Then Me.Top = rcArea.Top + rcArea.Height - Me.Height - 5
     End Sub
 
-    Private Sub fNotify1_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub fNotify_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         Me.Visible = True
         ' Activation is needed so that clicking elsewhere raises Deactivate, which closes the
         ' menu.

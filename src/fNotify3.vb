@@ -141,7 +141,7 @@ Public Class fNotify3
     End Sub
 
 
-    Private Sub fNotify1_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+    Private Sub fNotify_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         Me.Visible = True
         Me.Activate()
     End Sub

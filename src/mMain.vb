@@ -264,7 +264,7 @@ Module mMain
 
     End Sub
 
-    Public Function GetAriaInfo(ByRef area_id As String, ByRef area_name As String) As Boolean
+    Public Function GetAreaInfo(ByRef area_id As String, ByRef area_name As String) As Boolean
 
         Try
 

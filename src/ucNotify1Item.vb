@@ -58,7 +58,7 @@ Public Class ucNotify1Item
     ''' Crossing from the border onto the label raises MouseLeave on the control, so the label's
     ''' events must reapply the hover colours.
     ''' </summary>
-    Private Sub uNotify1Item_MouseEnterMove(sender As Object, e As EventArgs) Handles MyBase.MouseEnter, MyBase.MouseMove, Label1.MouseEnter, Label1.MouseMove
+    Private Sub ucNotify1Item_MouseEnterMove(sender As Object, e As EventArgs) Handles MyBase.MouseEnter, MyBase.MouseMove, Label1.MouseEnter, Label1.MouseMove
         If _Selected Then
             Me.BackColor = Color.FromArgb(51, 153, 255)
             Label1.BackColor = Color.FromArgb(153, 204, 255)
@@ -71,7 +71,7 @@ Public Class ucNotify1Item
     ''' <summary>
     ''' These are the Selected setter's colours; keep both in step.
     ''' </summary>
-    Private Sub uNotify1Item_MouseLeave(sender As Object, e As EventArgs) Handles MyBase.MouseLeave, Label1.MouseLeave
+    Private Sub ucNotify1Item_MouseLeave(sender As Object, e As EventArgs) Handles MyBase.MouseLeave, Label1.MouseLeave
         If _Selected Then
             Me.BackColor = Color.FromArgb(51, 153, 255)
             Label1.BackColor = Color.FromArgb(196, 225, 255)
@@ -81,7 +81,7 @@ Public Class ucNotify1Item
         End If
     End Sub
 
-    Private Sub uNotify1Item_Click(sender As Object, e As EventArgs) Handles MyBase.Click, Label1.Click
+    Private Sub ucNotify1Item_Click(sender As Object, e As EventArgs) Handles MyBase.Click, Label1.Click
         ' Sender is Me even for label clicks, so the owning list always gets the item itself.
         RaiseEvent Click(Me, EventArgs.Empty)
     End Sub

@@ -60,7 +60,7 @@ Public Class ucNotify2Item
     ''' MouseMove also reapplies the hover colours, so a Selected change made under the pointer
     ''' shows on the next move.
     ''' </summary>
-    Private Sub uNotify2Item_MouseEnterMove(sender As Object, e As EventArgs) Handles Me.MouseEnter, Me.MouseMove, Label1.MouseEnter, Label1.MouseMove
+    Private Sub ucNotify2Item_MouseEnterMove(sender As Object, e As EventArgs) Handles Me.MouseEnter, Me.MouseMove, Label1.MouseEnter, Label1.MouseMove
         If _Selected = True Then
             BackColor = Color.FromArgb(51, 153, 255)
             Label1.BackColor = Color.FromArgb(153, 204, 255)
@@ -70,7 +70,7 @@ Public Class ucNotify2Item
         End If
     End Sub
 
-    Private Sub uNotify2Item_MouseLeave(sender As Object, e As EventArgs) Handles Me.MouseLeave, Label1.MouseLeave
+    Private Sub ucNotify2Item_MouseLeave(sender As Object, e As EventArgs) Handles Me.MouseLeave, Label1.MouseLeave
         If _Selected = True Then
             BackColor = Color.FromArgb(51, 153, 255)
             Label1.BackColor = Color.FromArgb(196, 225, 255)
@@ -80,7 +80,7 @@ Public Class ucNotify2Item
         End If
     End Sub
 
-    Private Sub uNotify2Item_Click(sender As Object, e As EventArgs) Handles MyBase.Click, Label1.Click
+    Private Sub ucNotify2Item_Click(sender As Object, e As EventArgs) Handles MyBase.Click, Label1.Click
         RaiseEvent Click(Me, System.EventArgs.Empty)
     End Sub
 

@@ -77,7 +77,7 @@ Public Class ucNotify2Station
     ''' <summary>
     ''' Restores the same colours the Selected setter uses for the current state.
     ''' </summary>
-    Private Sub ucNotify23Station_MouseLeave(sender As Object, e As EventArgs) Handles Me.MouseLeave, PictureBox1.MouseLeave, Label1.MouseLeave
+    Private Sub ucNotify2Station_MouseLeave(sender As Object, e As EventArgs) Handles Me.MouseLeave, PictureBox1.MouseLeave, Label1.MouseLeave
         If _Selected = True Then
             BackColor = Color.FromArgb(51, 153, 255)
             Label1.BackColor = Color.FromArgb(196, 225, 255)
@@ -89,7 +89,7 @@ Public Class ucNotify2Station
         End If
     End Sub
 
-    Private Sub ucNotify3Station_Click(sender As Object, e As EventArgs) Handles MyBase.Click, PictureBox1.Click, Label1.Click
+    Private Sub ucNotify2Station_Click(sender As Object, e As EventArgs) Handles MyBase.Click, PictureBox1.Click, Label1.Click
         RaiseEvent Click(Me, System.EventArgs.Empty)
     End Sub
 

@@ -49,7 +49,7 @@ Public Class ucNotify3Item
         End Get
     End Property
 
-    Private Sub ucNotify1Item_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub ucNotify3Item_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Leaves a 1-pixel rim for the border, e.g. 260x22 gives a 258x20 label. The anchors keep
         ' the rim on resize.
         Label1.SetBounds(1, 1, Width - 2, Height - 2)
@@ -59,7 +59,7 @@ Public Class ucNotify3Item
     ''' MouseMove also reapplies the hover colours, so a Selected change made under the pointer
     ''' shows on the next move.
     ''' </summary>
-    Private Sub uNotify1Item_MouseEnterMove(sender As Object, e As EventArgs) Handles Me.MouseEnter, Me.MouseMove, Label1.MouseEnter, Label1.MouseMove
+    Private Sub ucNotify3Item_MouseEnterMove(sender As Object, e As EventArgs) Handles Me.MouseEnter, Me.MouseMove, Label1.MouseEnter, Label1.MouseMove
         If _Selected = True Then
             BackColor = Color.FromArgb(51, 153, 255)
             Label1.BackColor = Color.FromArgb(153, 204, 255)
@@ -69,7 +69,7 @@ Public Class ucNotify3Item
         End If
     End Sub
 
-    Private Sub uNotify1Item_MouseLeave(sender As Object, e As EventArgs) Handles Me.MouseLeave, Label1.MouseLeave
+    Private Sub ucNotify3Item_MouseLeave(sender As Object, e As EventArgs) Handles Me.MouseLeave, Label1.MouseLeave
         If _Selected = True Then
             BackColor = Color.FromArgb(51, 153, 255)
             Label1.BackColor = Color.FromArgb(196, 225, 255)
@@ -79,7 +79,7 @@ Public Class ucNotify3Item
         End If
     End Sub
 
-    Private Sub uNotify1Item_Click(sender As Object, e As EventArgs) Handles MyBase.Click, Label1.Click
+    Private Sub ucNotify3Item_Click(sender As Object, e As EventArgs) Handles MyBase.Click, Label1.Click
         RaiseEvent Click(Me, System.EventArgs.Empty)
     End Sub
 

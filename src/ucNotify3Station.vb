@@ -61,7 +61,7 @@ Public Class ucNotify3Station
         End Set
     End Property
 
-    Private Sub ucNotify1Station_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ucNotify3Station_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Insets Label1 by one pixel on each side so the border stays visible. Its anchors keep
         ' that inset when the control is resized.
         Me.Label1.SetBounds(1, 1, Me.Width - 2, Me.Height - 2)
@@ -71,7 +71,7 @@ Public Class ucNotify3Station
     ''' Also handled on the child controls, because they receive the mouse instead of the control.
     ''' Hovering over a selected item uses a darker fill than plain selection.
     ''' </summary>
-    Private Sub ucNotify1Station_MouseEnterMove(sender As Object, e As EventArgs) Handles MyBase.MouseEnter, Label1.MouseEnter, PictureBox1.MouseEnter, MyBase.MouseMove, Label1.MouseMove, PictureBox1.MouseMove
+    Private Sub ucNotify3Station_MouseEnterMove(sender As Object, e As EventArgs) Handles MyBase.MouseEnter, Label1.MouseEnter, PictureBox1.MouseEnter, MyBase.MouseMove, Label1.MouseMove, PictureBox1.MouseMove
         If _Selected Then
             Me.BackColor = Color.FromArgb(51, 153, 255)
             Me.Label1.BackColor = Color.FromArgb(153, 204, 255)
@@ -86,7 +86,7 @@ Public Class ucNotify3Station
     ''' <summary>
     ''' Restores exactly the colours the Selected setter applies.
     ''' </summary>
-    Private Sub ucNotify1Station_MouseLeave(sender As Object, e As EventArgs) Handles MyBase.MouseLeave, Label1.MouseLeave, PictureBox1.MouseLeave
+    Private Sub ucNotify3Station_MouseLeave(sender As Object, e As EventArgs) Handles MyBase.MouseLeave, Label1.MouseLeave, PictureBox1.MouseLeave
         If _Selected Then
             Me.BackColor = Color.FromArgb(51, 153, 255)
             Me.Label1.BackColor = Color.FromArgb(196, 225, 255)
@@ -101,7 +101,7 @@ Public Class ucNotify3Station
     ''' <summary>
     ''' Re-raised with this control as sender. Clicks on the logo are not handled.
     ''' </summary>
-    Private Sub ucNotify1Station_Click(sender As Object, e As EventArgs) Handles MyBase.Click, Label1.Click
+    Private Sub ucNotify3Station_Click(sender As Object, e As EventArgs) Handles MyBase.Click, Label1.Click
         RaiseEvent Click(Me, System.EventArgs.Empty)
     End Sub
 End Class

@@ -105,7 +105,7 @@ Public Class MainWindowTests
         RadikoSite.Site.Redirect(CType(closed.LocalEndpoint, Net.IPEndPoint).Port)
         closed.Stop()
         Try
-            Assert.False(GetAriaInfo("", ""))
+            Assert.False(GetAreaInfo("", ""))
             Assert.False(GetStation("JP13", New ArrayList))
             Using app As New App()
                 Assert.Equal(ToolTipIcon.Error, app.Run(Function() app.Main.NotifyIcon1.BalloonTipIcon))
